@@ -28,6 +28,7 @@ Module LProgCom
         Dim xdtn() As String
         Dim Ln1, Lna As Integer
 
+        KfileOK = 0
         Dim stledrU As New System.IO.StreamReader(fxx)
         xdtn = stledrU.ReadLine.Split(",")
         ' Both header checks return before any global is assigned, so a rejected file leaves the
@@ -107,6 +108,7 @@ Module LProgCom
         Next Lna
 
         stledrU.Close()
+        KfileOK = 1
     End Sub
 
     '
