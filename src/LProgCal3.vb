@@ -140,13 +140,13 @@ Public Class LProgCal3
                 For K2 = 1 To N
                     K3 = 2 * K2 - 1
                     Amat(0, K3) = C(K2)
-                    Amat(0, K3 + 1) = C(K2)
+                    Amat(0, K3 + 1) = -C(K2)
                 Next
             Else
                 For K2 = 1 To N
                     K3 = 2 * K2 - 1
                     Amat(0, K3) = -C(K2)
-                    Amat(0, K3 + 1) = -C(K2)
+                    Amat(0, K3 + 1) = C(K2)
                 Next
             End If
         Else
@@ -398,13 +398,13 @@ Public Class LProgCal3
                     ' Tcz is used here in place of C, so Amat(0,0) includes the substituted small
                     ' costs.
                     Amat(0, K3) = Tcz(K2)
-                    Amat(0, K3 + 1) = Tcz(K2)
+                    Amat(0, K3 + 1) = -Tcz(K2)
                 Next
             Else
                 For K2 = 1 To N
                     K3 = 2 * K2 - 1
                     Amat(0, K3) = -Tcz(K2)
-                    Amat(0, K3 + 1) = -Tcz(K2)
+                    Amat(0, K3 + 1) = Tcz(K2)
                 Next
             End If
         Else
@@ -818,9 +818,9 @@ Public Class LProgCal3
             ierror = 1
         End If
         If ierror = 0 And kstep = 0 Then
-            ' After phase 1, a right-hand side above Epsi in the phase-1 row is reported as no
-            ' feasible solution, and phase 2 is then skipped.
-            If Amat(K0, 0) > Epsi Then
+            ' After phase 1, a right-hand side below -Epsi in the phase-1 row (minus the sum of the
+            ' artificials still in the basis) is reported as no feasible solution, and phase 2 is skipped.
+            If Amat(K0, 0) < -Epsi Then
                 ierror = 1
             End If
         End If
