@@ -1,0 +1,74 @@
+' 表のデータ入力（LProgDat2）：設定、-99 による行の削除、コピー・貼り付け・取り消し
+Public Class LProgDat2Test
+
+    Private Function Open() As LProgDat2
+        Dim F As New LProgDat2
+        F.Show()
+        Return F
+    End Function
+
+    <Fact>
+    Public Sub SettingWalksTheTablesAndStoresValues()
+        LoadData(1, 0, "0,0", {"-1,0,0,0"}, {"0,0,0"})
+        Dim F As LProgDat2 = Open()
+        Assert.Equal("不等式制約のデータ入力", F.Label1.Text)
+        SetCell(F, 1, 0, "1") : SetCell(F, 2, 0, "2") : SetCell(F, 3, 0, "3") : SetCell(F, 4, 0, "4")
+        F.Button1.PerformClick()
+        Assert.Equal("等式制約のデータ入力", F.Label1.Text)
+        SetCell(F, 1, 0, "5") : SetCell(F, 2, 0, "6") : SetCell(F, 3, 0, "7")
+        F.Button1.PerformClick()
+        Assert.Equal("目的関数ﾃﾞｰﾀの入力", F.Label1.Text)
+        SetCell(F, 1, 0, "8") : SetCell(F, 1, 1, "9")
+        F.Button1.PerformClick()
+        Assert.True(F.IsDisposed)
+        Assert.Equal({1, 2, 3, 4, 5, 6, 7, 8, 9}, {KindRest(1), Tk(1, 1), Tk(1, 2), Tf(1), Tke(1, 1), Tke(1, 2), Tfe(1), C(1), C(2)})
+        OpenForm(Of LProgDat1)().Close()
+        ’等式制約が無いときは目的関数へ進む
+        LoadData(1, 0, "0,0", {"-1,0,0,0"})
+        F = Open()
+        F.Button1.PerformClick()
+        Assert.Equal("目的関数ﾃﾞｰﾀの入力", F.Label1.Text)
+        F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MinusNinetyNineDeletesRows()
+        LoadData(1, 0, "0,0", {"-1,1,1,1", "-1,2,2,2", "1,3,3,3"}, {"4,4,4", "5,5,5", "6,6,6"})
+        Dim F As LProgDat2 = Open()
+        SetCell(F, 1, 1, "-99")
+        F.Button1.PerformClick()
+        Assert.Equal({2, 2, -1, 1, 1, 3, 3}, {Nrest, Nrestb, KindRest(1), Tf(1), KindRest(2), Tk(2, 1), Tf(2)})
+        SetCell(F, 1, 0, "-99")
+        F.Button1.PerformClick()
+        Assert.Equal({2, 2, 5, 5, 6, 6}, {Nequa, Nequab, Tke(1, 1), Tfe(1), Tke(2, 2), Tfe(2)})
+        F.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PasteUndoAndCopy()
+        LoadData(1, 0, "0,0", {"-1,1,2,3", "-1,4,5,6"})
+        Dim F As LProgDat2 = Open()
+        Clipboard.SetText("7" & vbTab & "8" & vbTab & "9" & vbCrLf & "10,11,12" & vbCrLf & "13,14,15" & vbCrLf)
+        F.DataGrid1.CurrentCell = F.DataGrid1(2, 0)
+        F.Button4.PerformClick()
+        Assert.Equal({7, 8, 9, 10, 11, 12}, {Tk(1, 1), Tk(1, 2), Tf(1), Tk(2, 1), Tk(2, 2), Tf(2)})
+        Assert.Equal("11", Trim(F.DataGrid1(3, 1).Value))
+        F.Button5.PerformClick()
+        Assert.Equal({1, 2, 3, 4, 5, 6}, {Tk(1, 1), Tk(1, 2), Tf(1), Tk(2, 1), Tk(2, 2), Tf(2)})
+        ’コピーして、別の場所へ Ctrl+V で貼り付ける
+        F.DataGrid1.ClearSelection()
+        F.DataGrid1(2, 0).Selected = True
+        F.DataGrid1(3, 0).Selected = True
+        F.Button3.PerformClick()
+        F.DataGrid1.CurrentCell = F.DataGrid1(2, 1)
+        Key(F, Keys.Control Or Keys.V)
+        Assert.Equal({1, 2, 1, 2, 6}, {Tk(1, 1), Tk(1, 2), Tk(2, 1), Tk(2, 2), Tf(2)})
+        ’表を移った後の取り消しは断る
+        F.Button1.PerformClick()
+        Dismiss(Sub() F.Button5.PerformClick())
+        Assert.Equal({"操作エラー"}, Captions)
+        Assert.Equal({1, 2}, {Tk(2, 1), Tk(2, 2)})
+        F.Close()
+    End Sub
+
+End Class
