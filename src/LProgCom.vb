@@ -329,7 +329,7 @@ Module LProgCom
     Public Sub UFileAddA()
         Dim Ln, flame As Integer
         flame = 0
-        For Ln = 2 To 6
+        For Ln = 1 To 6
             ' When the name is already in slot Ln, only slots 0 to Ln-1 shift down. The old copy
             ' is overwritten, and the new name lands in slot 1 without a duplicate.
             If UFileA(Ln) = UFileA(0) Then

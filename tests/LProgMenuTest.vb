@@ -75,7 +75,7 @@ Public Class LProgMenuTest
     Public Sub RecentListMovesToTopDropsOldestAndComesBack()
         DirOpen = Application.StartupPath
         Array.Clear(UFileA, 0, 7)
-        For Each f As String In {"1", "2", "3", "4", "5", "6", "3", "7"}
+        For Each f As String In {"1", "2", "3", "4", "5", "6", "3", "7", "7"}
             UFileA(0) = f & ".csv"
             UFileAddA()
         Next
