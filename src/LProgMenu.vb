@@ -1,5 +1,7 @@
 Public Class LProgMenu
 
+    Const FilterCsv As String = "CSVファイル (*.csv)|*.csv|すべてのファイル (*.*)|*.*"
+
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -52,14 +54,14 @@ Public Class LProgMenu
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim Dlg As New OpenFileDialog
         Dlg.FileName = Fm
-        Dlg.Filter = "CSVファイル (*.csv)|*.csv|すべてのファイル (*.*)|*.*"
+        Dlg.Filter = FilterCsv
         If Dlg.ShowDialog() = DialogResult.OK Then FileOpenA(Dlg.FileName)
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim Dlg As New SaveFileDialog
         Dlg.FileName = Fm
-        Dlg.Filter = "CSVファイル (*.csv)|*.csv|すべてのファイル (*.*)|*.*"
+        Dlg.Filter = FilterCsv
         If Dlg.ShowDialog() = DialogResult.OK Then FileSaveA(Dlg.FileName)
     End Sub
 
@@ -78,7 +80,7 @@ Public Class LProgMenu
         Else
             Dlg.FileName = Fy
         End If
-        Dlg.Filter = "CSVファイル (*.csv)|*.csv|すべてのファイル (*.*)|*.*"
+        Dlg.Filter = FilterCsv
         If Dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
         Fy = Dlg.FileName
         TmpFileOut()
