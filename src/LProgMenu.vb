@@ -10,7 +10,12 @@ Public Class LProgMenu
         ’プログラムのフォルダと改行文字を設定し、前回の状態を読み込む
         DirOpen = Application.StartupPath
         Cr = vbCrLf
+        Fm = "" : Fy = ""
         TmpFileIn()
+        ’前回のデータファイルを読み込む（無いとき、読めないときはデータファイル無し）
+        KfileOK = 0
+        If IO.File.Exists(Fm) Then DfileInputU(Fm)
+        If KfileOK = 0 Then Fm = ""
         OptFileIn()
         UseFileAIn()
         CheckBox1.Checked = (KdataBackup = 1)

@@ -9,19 +9,39 @@ Public Class LProgMenuTest
 
     <Fact>
     Public Sub StartRestoresTheLastState()
-        DirOpen = Application.StartupPath
-        Fm = "前回.csv" : Fy = "前回_res.csv" : TmpFileOut()
+        Dim f As String = LoadData(1, 1, "3,2", {"-1,1,1,4", "-1,1,3,6"})
+        Dim Want As String = Snap()
+        Fm = f : Fy = "前回_res.csv" : TmpFileOut()
         KdataBackup = 1 : OptFileOut()
         Array.Clear(UFileA, 0, 7) : UFileA(1) = "a.csv" : UFileA(2) = "b.csv" : UseFileAOut()
         Fm = "" : Fy = "" : KdataBackup = 0 : Cr = "" : DirOpen = ""
         Array.Clear(UFileA, 0, 7)
+        N = 0 : Nrest = 0 : Title = "" : C = Nothing
         Dim M As LProgMenu = Start()
-        Assert.Equal({Application.StartupPath, vbCrLf, "前回.csv", "前回_res.csv", "a.csv", "b.csv"}, {DirOpen, Cr, Fm, Fy, UFileA(1), UFileA(2)})
+        Assert.Equal({Application.StartupPath, vbCrLf, f, "前回_res.csv", "a.csv", "b.csv"}, {DirOpen, Cr, Fm, Fy, UFileA(1), UFileA(2)})
+        Assert.Equal(Want, Snap())
         Assert.Equal({"a.csv", "b.csv"}, M.ListBox1.Items.Cast(Of String))
         Assert.True(M.CheckBox1.Checked)
-        Assert.Equal("前回.csv", M.Label3.Text)
+        Assert.Equal(f, M.Label3.Text)
         M.CheckBox1.Checked = False
         M.Close()
+        ’前回のデータファイルが無くなっていれば、データファイル無しで開く
+        Fm = Pth("t_missing.csv") : TmpFileOut()
+        M = Start()
+        Assert.Equal({"", ""}, {Fm, M.Label3.Text})
+        M.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FirstRunLeavesTheResultFileEmpty()
+        DirOpen = Application.StartupPath
+        IO.File.Delete(Pth("LinearProg.tmp"))
+        Fm = Nothing : Fy = Nothing
+        Dim M As LProgMenu = Start()
+        M.FileOpenA(LoadData(1, 1, "3,2", {"-1,1,1,4"}))
+        M.Close()
+        Start().Close()
+        Assert.Equal("", Fy)
     End Sub
 
     <Fact>
