@@ -84,6 +84,7 @@ Partial Class LProgDat2
         '
         'DataGrid1
         '
+        Me.DataGrid1.AllowUserToAddRows = False
         Me.DataGrid1.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.ColumnHeader
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle1.BackColor = System.Drawing.SystemColors.Control

@@ -65,7 +65,7 @@ Public Class LProgDat2
                 GDatDisp()
         End Select
         ' Puts the cursor back on the cell where the paste began.
-        DataGrid1.CurrentCell = DataGrid1(Jnum, Inum)
+        If Inum < DataGrid1.RowCount Then DataGrid1.CurrentCell = DataGrid1(Jnum, Inum)
     End Sub
     Private Sub EDatDisp() ’等式データの表示
         ’データグリッド用のデータテーブルを作成
@@ -97,7 +97,7 @@ Public Class LProgDat2
         DataGrid1.DataSource = Dtx
         ’長い行は、カーソルの動きによってスクロールさせるため
         ’先頭行が固定となる現象の対応
-        DataGrid1.FirstDisplayedScrollingRowIndex = Inum
+        If Inum < DataGrid1.RowCount Then DataGrid1.FirstDisplayedScrollingRowIndex = Inum
         DataGrid1.FirstDisplayedScrollingColumnIndex = Jnum
     End Sub
     ''' <summary>
@@ -172,7 +172,7 @@ Public Class LProgDat2
         DataGrid1.DataSource = Dtx
         ’長い行は、カーソルの動きによってスクロールさせるため
         ’先頭行が固定となる現象の対応
-        DataGrid1.FirstDisplayedScrollingRowIndex = Inum
+        If Inum < DataGrid1.RowCount Then DataGrid1.FirstDisplayedScrollingRowIndex = Inum
         DataGrid1.FirstDisplayedScrollingColumnIndex = Jnum
     End Sub
     Private Sub GDatStore()
@@ -196,8 +196,9 @@ Public Class LProgDat2
         ’列ごとの分割のための区切り文字（タブとカンマ）
         separE2 = New Char() {ControlChars.Tab, ","c}
 
-        ’クリップボードのデータの形式チェック
-        If Not Windows.Forms.Clipboard.GetDataObject.GetDataPresent( _
+        If DataGrid1.CurrentCell Is Nothing Then Exit Sub ’行の無い表
+        ’クリップボードのデータの形式チェック（空のときは Nothing）
+        If Windows.Forms.Clipboard.GetDataObject Is Nothing OrElse Not Windows.Forms.Clipboard.GetDataObject.GetDataPresent( _
         DataFormats.Text) Then
             MsgBox("クリップボードのデータ形式が違います！", _
             MsgBoxStyle.OkOnly, "データエラー")
@@ -312,7 +313,7 @@ Public Class LProgDat2
                 GDatDisp()
         End Select
 
-        DataGrid1.CurrentCell = DataGrid1(Jnum, Inum)
+        If Inum < DataGrid1.RowCount Then DataGrid1.CurrentCell = DataGrid1(Jnum, Inum)
     End Sub
     Private Sub RDatDisp() ’不等式データの表示
         ’データグリッド用のデータテーブルを作成
@@ -346,7 +347,7 @@ Public Class LProgDat2
         DataGrid1.DataSource = Dtx
         ’長い行は、カーソルの動きによってスクロールさせるため
         ’先頭行が固定となる現象の対応
-        DataGrid1.FirstDisplayedScrollingRowIndex = Inum
+        If Inum < DataGrid1.RowCount Then DataGrid1.FirstDisplayedScrollingRowIndex = Inum
         DataGrid1.FirstDisplayedScrollingColumnIndex = Jnum
     End Sub
     ''' <summary>
@@ -461,6 +462,7 @@ Public Class LProgDat2
     End Sub
 
     Private Sub DataGrid1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGrid1.MouseUp
+        If Not DataGrid1.ContainsFocus Then DataGrid1.Focus() ’ボタンで編集が終わると入力先が無くなるため
         KdataChange = 1
         Kchange = 1
     End Sub

@@ -32,6 +32,21 @@ Public Class LProgDat2Test
     End Sub
 
     <Fact>
+    Public Sub EnterOnTheLastRowKeepsEveryRowOfTheNextTables()
+        LoadData(1, 0, "2,3", {"-1,1,1,4", "-1,1,3,6"}, {"1,1,5"})
+        Dim F As LProgDat2 = Open()
+        SetCell(F, 4, 1, "7")
+        Key(F, Keys.Enter)
+        F.Button1.PerformClick()
+        Assert.Equal({1, 7}, {F.DataGrid1.RowCount, Tf(2)})
+        Assert.Equal("5", Trim(F.DataGrid1(3, 0).Value))
+        F.Button1.PerformClick()
+        Assert.Equal(2, F.DataGrid1.RowCount)
+        Assert.Equal("3", Trim(F.DataGrid1(1, 1).Value))
+        F.Close()
+    End Sub
+
+    <Fact>
     Public Sub MinusNinetyNineDeletesRows()
         LoadData(1, 0, "0,0", {"-1,1,1,1", "-1,2,2,2", "1,3,3,3"}, {"4,4,4", "5,5,5", "6,6,6"})
         Dim F As LProgDat2 = Open()
@@ -48,8 +63,13 @@ Public Class LProgDat2Test
     Public Sub PasteUndoAndCopy()
         LoadData(1, 0, "0,0", {"-1,1,2,3", "-1,4,5,6"})
         Dim F As LProgDat2 = Open()
-        Clipboard.SetText("7" & vbTab & "8" & vbTab & "9" & vbCrLf & "10,11,12" & vbCrLf & "13,14,15" & vbCrLf)
         F.DataGrid1.CurrentCell = F.DataGrid1(2, 0)
+        ’クリップボードが空なら断り、何も変えない
+        Clipboard.Clear()
+        Dismiss(Sub() F.Button4.PerformClick())
+        Assert.Equal({"データエラー"}, Captions)
+        Assert.Equal({1, 2, 3, 4, 5, 6}, {Tk(1, 1), Tk(1, 2), Tf(1), Tk(2, 1), Tk(2, 2), Tf(2)})
+        Clipboard.SetText("7" & vbTab & "8" & vbTab & "9" & vbCrLf & "10,11,12" & vbCrLf & "13,14,15" & vbCrLf)
         F.Button4.PerformClick()
         Assert.Equal({7, 8, 9, 10, 11, 12}, {Tk(1, 1), Tk(1, 2), Tf(1), Tk(2, 1), Tk(2, 2), Tf(2)})
         Assert.Equal("11", Trim(F.DataGrid1(3, 1).Value))
