@@ -468,6 +468,7 @@ Public Class LProgDat2
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        If DataGrid1.CurrentCell Is Nothing Then Exit Sub ’行の無い表
         ' GetClipboardContent puts the selected cells on the clipboard as text with tab-separated
         ' fields, the form PasteTreat reads.
         Windows.Forms.Clipboard.SetDataObject(DataGrid1.GetClipboardContent())

@@ -60,6 +60,28 @@ Public Class LProgDat2Test
     End Sub
 
     <Fact>
+    Public Sub PasteOntoADeletedRowAndIntoAnEmptyTable()
+        LoadData(1, 0, "0,0", {"-1,1,2,3", "-1,4,5,6"})
+        Dim F As LProgDat2 = Open()
+        Clipboard.SetText("7,8")
+        SetCell(F, 1, 1, "-99")
+        F.Button4.PerformClick()
+        F.Button5.PerformClick()
+        Assert.Equal({1, 1}, {Nrest, F.DataGrid1.RowCount})
+        SetCell(F, 1, 0, "-99")
+        F.Button1.PerformClick()
+        F.Button2.PerformClick()
+        OpenForm(Of LProgDat1)().Close()
+        ’行の無い表ではコピーも貼り付けも何もしない
+        F = Open()
+        F.Button3.PerformClick()
+        F.Button4.PerformClick()
+        Assert.Equal({0, 0}, {Nrest, F.DataGrid1.RowCount})
+        Assert.Equal("7,8", Clipboard.GetText())
+        F.Close()
+    End Sub
+
+    <Fact>
     Public Sub PasteUndoAndCopy()
         LoadData(1, 0, "0,0", {"-1,1,2,3", "-1,4,5,6"})
         Dim F As LProgDat2 = Open()
