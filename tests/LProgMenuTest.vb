@@ -34,7 +34,6 @@ Public Class LProgMenuTest
 
     <Fact>
     Public Sub FirstRunLeavesTheResultFileEmpty()
-        DirOpen = Application.StartupPath
         IO.File.Delete(Pth("LinearProg.tmp"))
         Fm = Nothing : Fy = Nothing
         Dim M As LProgMenu = Start()
