@@ -67,7 +67,12 @@ Module TestHelp
     End Sub
 
     Sub Key(ByVal F As LProgDat2, ByVal k As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F.DataGrid1, {New KeyEventArgs(k)})
+        Raise(F.DataGrid1, "OnKeyDown", New KeyEventArgs(k))
+    End Sub
+
+    ’コントロールのイベントを、ユーザの操作と同じく On… メソッドで起こす
+    Sub Raise(ByVal Ctl As Control, ByVal name As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl, {e})
     End Sub
 
     Function OpenForm(Of T As Form)() As T
