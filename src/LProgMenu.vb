@@ -41,8 +41,9 @@ Public Class LProgMenu
         UFileDisp()
     End Sub
 
-    ’データファイルを開く（読み込めたときだけ Fm とする）
+    ’データファイルを開く（読み込めたときだけ Fm とする。最近使ったファイルが無くなっていれば断る）
     Sub FileOpenA(ByVal fxx As String)
+        If Not IO.File.Exists(fxx) Then MsgBox("ファイルが見つかりません！", , "データエラー") : Exit Sub
         DfileInputU(fxx)
         If KfileOK = 0 Then Exit Sub
         Fm = fxx

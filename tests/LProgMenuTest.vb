@@ -103,6 +103,22 @@ Public Class LProgMenuTest
         Array.Clear(UFileA, 0, 7)
         UseFileAIn()
         Assert.Equal(Want, UFileA.Skip(1))
+        ’無くなったファイルをダブルクリックすると断り、問題と Fm と一覧はそのまま
+        Dim M As LProgMenu = Start()
+        Dim g As String = Pth("t_gone.csv")
+        IO.File.WriteAllText(g, DataText(1, 0, "1", {"1,1,2"}, {}))
+        M.FileOpenA(g)
+        Dim h As String = LoadData(1, 1, "3,2", {"-1,1,1,4"})
+        M.FileOpenA(h)
+        IO.File.Delete(g)
+        Dim Got As String = Snap()
+        M.ListBox1.SelectedItem = g
+        Dismiss(Sub() Raise(M.ListBox1, "OnDoubleClick", EventArgs.Empty))
+        Assert.Equal({"データエラー"}, Captions)
+        Assert.Equal(Got, Snap())
+        Assert.Equal({h, h, g}, {Fm, UFileA(1), UFileA(2)})
+        Assert.Equal({h, g}, M.ListBox1.Items.Cast(Of String).Take(2))
+        M.Close()
     End Sub
 
     <Fact>
