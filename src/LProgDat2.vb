@@ -219,6 +219,9 @@ Public Class LProgDat2
         ’データグリッドの現在の選択行列位置の読み込み
         Grid1Col = DataGrid1.CurrentCell.ColumnIndex
         Grid1Row = DataGrid1.CurrentCell.RowIndex
+        For i = 0 To DataGrid1.CurrentCell.RowIndex - 1 ’上の-99の行は詰められるので開始行を上げる
+            If KStage < 2 AndAlso Val(Dtx.Rows(i)(1)) = -99 Then Grid1Row -= 1
+        Next
         Inum = Grid1Row ’処理の開始位置
         Jnum = Grid1Col
         KStageP = KStage ’貼りつけ時の状態記録（違った時はデータを戻させる）
@@ -228,12 +231,15 @@ Public Class LProgDat2
             Case 0 ’制約式の場合
                 ' Stores the grid first so unsaved edits and -99 deletions reach the arrays before
                 ' the paste writes over them, and the row limit below counts only the kept rows.
+                ' Redrawing makes the grid, and so the backup below, hold only the kept rows.
                 RDatStore()
+                RDatDisp()
                 ’データグリッドの行数値
                 Grid1Rmax = Nrest - 1
                 Grid1Cmax = N + 2
             Case 1 ’等式制約の場合
                 EDatStore()
+                EDatDisp()
                 ’データグリッドの行数値
                 Grid1Rmax = Nequa - 1
                 Grid1Cmax = N + 1

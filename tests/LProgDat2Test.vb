@@ -81,6 +81,22 @@ Public Class LProgDat2Test
         F.Close()
     End Sub
 
+    ’-99 の行より下への貼り付けは詰めた後の同じ行へ入り、取り消しは詰めた後の行に戻す
+    <Fact>
+    Public Sub PasteAndUndoBelowADeletedRow()
+        LoadData(1, 0, "0,0", {"-1,1,2,3", "-1,4,5,6", "-1,7,8,9"})
+        Dim F As LProgDat2 = Open()
+        Clipboard.SetText("10,11")
+        SetCell(F, 1, 0, "-99")
+        F.DataGrid1.CurrentCell = F.DataGrid1(2, 1)
+        F.Button4.PerformClick()
+        Assert.Equal({2, 10, 11, 6, 7}, {Nrest, Tk(1, 1), Tk(1, 2), Tf(1), Tk(2, 1)})
+        Assert.Equal({"10", "7"}, {Trim(F.DataGrid1(2, 0).Value), Trim(F.DataGrid1(2, 1).Value)})
+        F.Button5.PerformClick()
+        Assert.Equal({2, -1, 4, 5, 7, 8, 9}, {F.DataGrid1.RowCount, KindRest(1), Tk(1, 1), Tk(1, 2), Tk(2, 1), Tk(2, 2), Tf(2)})
+        F.Close()
+    End Sub
+
     <Fact>
     Public Sub PasteUndoAndCopy()
         LoadData(1, 0, "0,0", {"-1,1,2,3", "-1,4,5,6"})
