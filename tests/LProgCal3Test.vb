@@ -34,6 +34,9 @@ Public Class LProgCal3Test
     Public Sub FreeVariablesGoNegative()
         LoadData(0, 0, "1,2", {"1,1,0,-3", "1,0,1,-2", "-1,1,1,4"})
         Near({-7, -3, -2}, Solve())
+        ’ゼロ係数の自由変数（InitialSetS）
+        LoadData(0, 0, "1,2,0", {"1,1,0,0,-3", "1,0,1,0,-2", "1,0,0,1,-1", "-1,1,1,1,4"})
+        Near({-7, -3, -2, -1}, Solve())
     End Sub
 
     <Fact>
