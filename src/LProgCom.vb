@@ -30,6 +30,7 @@ Module LProgCom
 
         KfileOK = 0
         Dim stledrU As New System.IO.StreamReader(fxx)
+        Try ’空のファイル、行の足りないファイル、数値でない値は断り、ファイルを閉じる
         xdtn = stledrU.ReadLine.Split(",")
         ' Both header checks return before any global is assigned, so a rejected file leaves the
         ' loaded problem unchanged.
@@ -109,6 +110,11 @@ Module LProgCom
 
         stledrU.Close()
         KfileOK = 1
+        Catch
+            MsgBox("データファイルが違います！", , "データエラー")
+        Finally
+            stledrU.Close()
+        End Try
     End Sub
 
     '

@@ -55,13 +55,15 @@ Public Class LProgMenuTest
         Fm = ""
         TmpFileIn()
         Assert.Equal(f, Fm)
-        ’1行目が違うファイルは断り、問題と Fm はそのまま
+        ’1行目が違うファイル、空のファイルは断り、問題と Fm はそのまま
         Dim g As String = Pth("t_other.csv")
-        IO.File.WriteAllText(g, "別のファイル" & vbCrLf & "1,2")
-        Dismiss(Sub() M.FileOpenA(g))
-        Assert.Equal({"データエラー"}, Captions)
-        Assert.Equal({2, 1, 1}, {N, Nrest, Nequa})
-        Assert.Equal({f, f}, {Fm, UFileA(1)})
+        For Each s As String In {"別のファイル" & vbCrLf & "1,2", ""}
+            IO.File.WriteAllText(g, s)
+            Dismiss(Sub() M.FileOpenA(g))
+            Assert.Equal({"データエラー"}, Captions)
+            Assert.Equal({2, 1, 1}, {N, Nrest, Nequa})
+            Assert.Equal({f, f}, {Fm, UFileA(1)})
+        Next
         M.Close()
     End Sub
 
