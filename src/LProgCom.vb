@@ -233,9 +233,10 @@ Module LProgCom
     Sub FileName(ByRef fxx As String, ByRef fxb As String)
         Dim Ln As Integer
 
-        ' InStr finds the first dot, so "a.b.txt" gives "a".
-        Ln = InStr(fxx, ".")
-        If Ln > 0 Then
+        ' InStrRev finds the last dot, and only one after the last folder separator starts the
+        ' extension, so "c:\a.b\c.d.csv" gives "c:\a.b\c.d".
+        Ln = InStrRev(fxx, ".")
+        If Ln > InStrRev(Replace(fxx, "\", "/"), "/") Then
             fxb = Left(fxx, Ln - 1)   'ファイル名から拡張子無し名を作成
         Else
             fxb = fxx
