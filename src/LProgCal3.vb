@@ -301,9 +301,9 @@ Public Class LProgCal3
                 End If
             Next
             ' The row found is swapped up to position Kini together with its right-hand side and
-            ' kind. Kini moves on only after a swap. Kinii only counts passes, so at most Kset
-            ' passes are made.
-            If Ksearch > Kini Then
+            ' kind, unless it is there already. Kini moves on whenever a row is found. Kinii only
+            ' counts passes, so at most Kset passes are made.
+            If Ksearch > 0 Then
                 ' 位置交換する
                 If Ksearch > Kini Then
                     For K2 = 1 To N
@@ -709,8 +709,8 @@ Public Class LProgCal3
             K0 = 0
             imax = mset
         End If
-        ' The number of passes is capped at the number of columns, and reaching the cap is
-        ' reported as ierror 1.
+        ' The number of passes is capped at the number of columns, and reaching the cap without
+        ' an optimum is reported as ierror 1.
         nnz = nn
         k = 0
         Do
@@ -814,7 +814,8 @@ Public Class LProgCal3
             G.Clear(Color.White)
             G.DrawString(S1, Fnt, brush1, 1, 1)
         Loop While k < nnz And ierror = 0
-        If k = nnz Then
+        ' Kin is 0 when the loop ended at an optimum, even on the last pass.
+        If k = nnz And Kin > 0 Then
             ierror = 1
         End If
         If ierror = 0 And kstep = 0 Then
@@ -824,6 +825,9 @@ Public Class LProgCal3
                 ierror = 1
             End If
         End If
+        G.Dispose()
+        Fnt.Dispose()
+        brush1.Dispose()
     End Sub
     ''' <summary>
     ''' Phase 1 runs only when kind &gt; 0, that is, when some row has an artificial. Phase 2 runs
