@@ -30,7 +30,7 @@ Module LProgCom
 
         KfileOK = 0
         Dim stledrU As New System.IO.StreamReader(fxx)
-        Try ’空のファイル、行の足りないファイル、数値でない値は断り、ファイルを閉じる
+        Try '空のファイル、行の足りないファイル、数値でない値は断り、ファイルを閉じる
         xdtn = stledrU.ReadLine.Split(",")
         ' Both header checks return before any global is assigned, so a rejected file leaves the
         ' loaded problem unchanged.
