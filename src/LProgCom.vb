@@ -36,11 +36,9 @@ Module LProgCom
         ' loaded problem unchanged.
         If xdtn(0) <> "プログラム名" Then
             MsgBox("本ソフトのUTF-8データファイルとは違います！", , "データエラー")
-            stledrU.Close()
             Exit Sub
         ElseIf xdtn(1) <> "LinearProg" Then
             MsgBox("データファイルが違います！", , "データエラー")
-            stledrU.Close()
             Exit Sub
         Else
             Title = stledrU.ReadLine() '課題タイトル
@@ -58,18 +56,12 @@ Module LProgCom
         KindEval = xdtn(1)
 
         ' All arrays are 1-based and index 0 is unused. Each size is the count itself, e.g. ReDim
-        ' barr(Nrest) holds Nrest+1 elements.
-        Dim barr() As Integer
-        ReDim barr(Nrest)
-        KindRest = barr
-        Dim marr(Nrest, N) As Single
-        Tk = marr
-        Dim farr(Nrest) As Single
-        Tf = farr
-        Dim meqa(Nequa, N) As Single
-        Tke = meqa
-        Dim feqa(Nequa) As Single
-        Tfe = feqa
+        ' KindRest(Nrest) holds Nrest+1 elements.
+        ReDim KindRest(Nrest)
+        ReDim Tk(Nrest, N)
+        ReDim Tf(Nrest)
+        ReDim Tke(Nequa, N)
+        ReDim Tfe(Nequa)
         ReDim C(N)
 
         '不等式制約
@@ -108,7 +100,6 @@ Module LProgCom
             C(Lna) = xdtn(1)
         Next Lna
 
-        stledrU.Close()
         KfileOK = 1
         Catch
             MsgBox("データファイルが違います！", , "データエラー")
