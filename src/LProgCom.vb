@@ -239,11 +239,11 @@ Module LProgCom
     Sub OptFileIn()
         'LProgMenu.tmp から KdataBackup　を読み込む 
         '
-        Dim fm As String
+        Dim ft As String
         Dim stledrMenu As System.IO.StreamReader
-        fm = DirOpen & "\LProgMenu.tmp"
+        ft = DirOpen & "\LProgMenu.tmp"
         Try
-            stledrMenu = New System.IO.StreamReader(fm)
+            stledrMenu = New System.IO.StreamReader(ft)
             ' If the file is missing or cannot be read, the exception is swallowed and KdataBackup
             ' keeps its current value.
             KdataBackup = Val(stledrMenu.ReadLine())
@@ -254,9 +254,9 @@ Module LProgCom
 
     Public Sub OptFileOut()
         'LProgMenu.tmp へ KdataBackup　を書き込む 
-        Dim fm As String
-        fm = DirOpen & "\LProgMenu.tmp"
-        Dim stledwMenu As New System.IO.StreamWriter(fm)
+        Dim ft As String
+        ft = DirOpen & "\LProgMenu.tmp"
+        Dim stledwMenu As New System.IO.StreamWriter(ft)
         stledwMenu.WriteLine(KdataBackup)
         stledwMenu.Close()
     End Sub
@@ -289,21 +289,21 @@ Module LProgCom
     Sub TmpFileIn()
         'LinearProg.tmpから Fm,Fy を読み入れる 
         Dim ft As String
-        Dim ln, Kfnm As Integer
+        Dim kfl, Kfnm As Integer
 
         Try
             Kfnm = FreeFile()
             ft = DirOpen & "\LinearProg.tmp"
             FileOpen(Kfnm, ft, OpenMode.Input)
-            ' ln becomes 1 only after FileOpen succeeds, so the file is closed only when it was
+            ' kfl becomes 1 only after FileOpen succeeds, so the file is closed only when it was
             ' actually opened. On failure Fm and Fy keep their values.
-            ln = 1
+            kfl = 1
             Input(Kfnm, Fm)
             Input(Kfnm, Fy)
         Catch
         End Try
 
-        If ln > 0 Then FileClose(Kfnm)
+        If kfl > 0 Then FileClose(Kfnm)
     End Sub
     '
 
@@ -325,8 +325,8 @@ Module LProgCom
     ''' UFileA(0) holds the file to add, and slots 1 to 6 are the list, newest first.
     ''' </summary>
     Public Sub UFileAddA()
-        Dim Ln, flame As Integer
-        flame = 0
+        Dim Ln, Kfound As Integer
+        Kfound = 0
         For Ln = 1 To 6
             ' When the name is already in slot Ln, only slots 0 to Ln-1 shift down. The old copy
             ' is overwritten, and the new name lands in slot 1 without a duplicate.
@@ -334,11 +334,11 @@ Module LProgCom
                 For Lna As Integer = Ln - 1 To 0 Step -1
                     UFileA(Lna + 1) = UFileA(Lna)
                 Next
-                flame = 1
+                Kfound = 1
                 Exit For
             End If
         Next
-        If flame = 0 Then
+        If Kfound = 0 Then
             ' When the name is not found, everything shifts down one slot and slot 6 is dropped.
             For Ln = 5 To 0 Step -1
                 UFileA(Ln + 1) = UFileA(Ln)
@@ -349,11 +349,11 @@ Module LProgCom
     Public Sub UseFileAIn()
         Dim Ln, kfl, kop As Integer
 
-        Dim fm As String
+        Dim ft As String
         Try
             kop = FreeFile()
-            fm = DirOpen & "\LProgUFileA.tmp"
-            FileOpen(kop, fm, OpenMode.Input)
+            ft = DirOpen & "\LProgUFileA.tmp"
+            FileOpen(kop, ft, OpenMode.Input)
             ' kfl marks a successful open, so FileClose runs only for an open file. Entries are
             ' loaded from slot 1.
             kfl = 1
