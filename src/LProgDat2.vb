@@ -1,4 +1,3 @@
-Imports System.Data
 Public Class LProgDat2
 
     ''' <summary>

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' テストの補助：メッセージボックスを閉じる、データファイルを作る、結果ファイルを読む
 Module TestHelp
 
