@@ -69,7 +69,7 @@ Public Class LProgDat2
     Private Sub EDatDisp() ’等式データの表示
         ’データグリッド用のデータテーブルを作成
         Dim dt As New DataTable()
-        Dim SexN As String, i As Integer, K As Integer
+        Dim ColName As String, i As Integer, K As Integer
         Label1.Text = "等式制約のデータ入力"
         Label2.Text = ""
         Label3.Text = _
@@ -77,8 +77,8 @@ Public Class LProgDat2
         dt.MinimumCapacity = Nequa ’データサイズ指定
         dt.Columns.Add("等式番号", GetType(String)) ’テーブル名の定義
         For i = 1 To N
-            SexN = "係数" & LTrim(Str(i))
-            dt.Columns.Add(SexN, GetType(String))
+            ColName = "係数" & LTrim(Str(i))
+            dt.Columns.Add(ColName, GetType(String))
         Next
         dt.Columns.Add("右辺の値", GetType(String))
         For K = 1 To Nequa
@@ -323,7 +323,7 @@ Public Class LProgDat2
     Private Sub RDatDisp() ’不等式データの表示
         ’データグリッド用のデータテーブルを作成
         Dim dt As New DataTable()
-        Dim SexN As String, K As Integer, i As Integer
+        Dim ColName As String, K As Integer, i As Integer
         Label1.Text = "不等式制約のデータ入力"
         Label2.Text = "［式の種別］-1:≦の不等式、1:≧の不等式"
         Label3.Text = _
@@ -332,8 +332,8 @@ Public Class LProgDat2
         dt.Columns.Add("式番号", GetType(String)) ’テーブル名の定義
         dt.Columns.Add("式の種別", GetType(String)) ’テーブル名の定義
         For K = 1 To N
-            SexN = "係数" & LTrim(Str(K))
-            dt.Columns.Add(SexN, GetType(String))
+            ColName = "係数" & LTrim(Str(K))
+            dt.Columns.Add(ColName, GetType(String))
         Next
         dt.Columns.Add("右辺の値", GetType(String))
         For i = 1 To Nrest
